@@ -6,6 +6,7 @@ Namespace ASP
 
     Public Class ip_dashboardip_aspx
         Inherits Global.IP_DashboardIP
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
         Private Shared __stringResource As Object
