@@ -66,11 +66,9 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Sub __BuildControlContent2(ByVal __ctrl As Control)
-            Dim dashbordControl As HtmlGenericControl
             Dim parser As IParserAccessor = __ctrl
             parser.AddParsedSubObject(New LiteralControl(vbCrLf))
-            dashbordControl = __BuildControldashbord()
-            parser.AddParsedSubObject(dashbordControl)
+            parser.AddParsedSubObject(__BuildControldashbord())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbCrLf))
         End Sub
 
