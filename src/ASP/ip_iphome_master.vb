@@ -1,7 +1,3 @@
-Imports System.Web.UI
-Imports System.Web.UI.HtmlControls
-Imports System.Web.UI.WebControls
-
 Namespace ASP
 
     ''' <summary>
